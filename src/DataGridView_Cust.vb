@@ -1,0 +1,111 @@
+Public Class DataGridView_Cust
+
+    Public Sub New()
+
+        ' この呼び出しは、Windows フォーム デザイナで必要です。
+        InitializeComponent()
+
+    End Sub
+
+#Region " 行番号の表示 "
+    Private _ShowNumber As Boolean = False
+
+    <System.ComponentModel.Description("行番号を振るかどうかを指定します。")> _
+    <System.ComponentModel.Category("表示2")> _
+    <System.ComponentModel.DefaultValue(False)> _
+    Public Property ShowRowNumber() As Boolean
+        Set(ByVal value As Boolean)
+            _ShowNumber = value
+        End Set
+        Get
+            Return _ShowNumber
+        End Get
+    End Property
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub DataGridView_Cust_RowPostPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowPostPaintEventArgs) Handles Me.RowPostPaint
+        If _ShowNumber = False Then
+            Return
+        End If
+        Dim rc As Rectangle
+        ' Four pixels are taken off the header width so the right-aligned number keeps a margin
+        ' from the header's right edge.
+        rc = New Rectangle(e.RowBounds.Location.X, e.RowBounds.Location.Y, RowHeadersWidth - 4, Rows(e.RowIndex).Height)
+        ' Numbers are 1-based: row index 0 is drawn as "1", row index 9 as "10".
+        TextRenderer.DrawText(e.Graphics, (e.RowIndex + 1).ToString(), RowHeadersDefaultCellStyle.Font, rc, RowHeadersDefaultCellStyle.ForeColor, TextFormatFlags.VerticalCenter Or TextFormatFlags.Right)
+    End Sub
+#End Region
+
+#Region " Enterキーで上下左右 "
+    Public Enum EnterMode_Type
+        None
+        LeftRight
+        UpDown
+    End Enum
+
+    Private _EnterFocus As EnterMode_Type = EnterMode_Type.None
+
+    <System.ComponentModel.Description("Enterキーによるフォーカスの上下、左右の移動を有効にします。")> _
+    <System.ComponentModel.Category("動作2")> _
+    Public Property EnterFocus() As EnterMode_Type
+        Set(ByVal value As EnterMode_Type)
+            _EnterFocus = value
+        End Set
+        Get
+            Return _EnterFocus
+        End Get
+    End Property
+    ''' <summary>
+    ''' Together with ResetEnterFocus, the designer saves EnterFocus only when it is not None and
+    ''' can reset it to None.
+    ''' </summary>
+    Private Function ShouldSerializeEnterFocus() As Boolean
+        Return EnterFocus.Equals(EnterMode_Type.None) = False
+    End Function
+    Private Sub ResetEnterFocus()
+        _EnterFocus = EnterMode_Type.None
+    End Sub
+
+    Protected Overrides Function ProcessDialogKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
+        If EnterFocus = EnterMode_Type.UpDown Then
+            If ((keyData And Keys.KeyCode) = Keys.Enter) Then
+                ' Only the key code is compared, so Enter with any modifier also moves down here.
+                Return ProcessDownKey(keyData)
+            End If
+        ElseIf EnterFocus = EnterMode_Type.LeftRight Then
+            If ((keyData And Keys.KeyCode) = Keys.Enter) Then
+                ' Calling again with Tab does not loop: Tab is not Enter, so it falls through to
+                ' the base handling. Modifiers are not passed on.
+                Return ProcessDialogKey(Keys.Tab)
+            End If
+        End If
+
+        Return MyBase.ProcessDialogKey(keyData)
+    End Function
+
+    Protected Overrides Function ProcessDataGridViewKey(ByVal e As System.Windows.Forms.KeyEventArgs) As Boolean
+        If EnterFocus = EnterMode_Type.UpDown Then
+            If e.KeyCode = Keys.Enter Then
+                ' Only Shift by itself reverses direction; Ctrl+Enter or Ctrl+Shift+Enter still
+                ' move forward.
+                If e.Modifiers <> Keys.Shift Then
+                    Return ProcessDownKey(e.KeyCode)
+                Else
+                    Return ProcessUpKey(e.KeyCode)
+                End If
+            End If
+        ElseIf EnterFocus = EnterMode_Type.LeftRight Then
+            If e.KeyCode = Keys.Enter Then
+                If e.Modifiers <> Keys.Shift Then
+                    Return ProcessDialogKey(Keys.Tab)
+                Else
+                    Return ProcessDialogKey(Keys.Tab Or Keys.Shift)
+                End If
+            End If
+        End If
+
+        Return MyBase.ProcessDataGridViewKey(e)
+    End Function
+#End Region
+
+End Class
