@@ -41,7 +41,7 @@ Partial Class FrmWireMainte
         Me.Label2 = New System.Windows.Forms.Label()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.GroupBox2 = New System.Windows.Forms.GroupBox()
-        Me.dgvWireMainte = New Gslsn08.Win.Forms.DataGridView_Cust()
+        Me.dgvWireMainte = New DataGridView_Cust()
         lblSyubetsu = New System.Windows.Forms.Label()
         lblSensyu = New System.Windows.Forms.Label()
         lblKei = New System.Windows.Forms.Label()
@@ -317,7 +317,7 @@ Partial Class FrmWireMainte
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.dgvWireMainte.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgvWireMainte.ColumnHeadersVisible = False
-        Me.dgvWireMainte.EnterFocus = Gslsn08.Win.Forms.DataGridView_Cust.EnterMode_Type.LeftRight
+        Me.dgvWireMainte.EnterFocus = DataGridView_Cust.EnterMode_Type.LeftRight
         Me.dgvWireMainte.Location = New System.Drawing.Point(8, 49)
         Me.dgvWireMainte.Name = "dgvWireMainte"
         Me.dgvWireMainte.RowHeadersWidth = 50
@@ -352,7 +352,7 @@ Partial Class FrmWireMainte
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents dgvWireMainte As Gslsn08.Win.Forms.DataGridView_Cust
+    Friend WithEvents dgvWireMainte As DataGridView_Cust
     Friend WithEvents btnCsvExprot As System.Windows.Forms.Button
     Friend WithEvents btnDgvReset As System.Windows.Forms.Button
     Friend WithEvents btnRowDelete As System.Windows.Forms.Button
