@@ -36,6 +36,40 @@ Public Class DataGridView_Cust
     End Sub
 #End Region
 
+#Region " Monoでの検証 "
+    Private _validating As Boolean
+
+    ''' <summary>
+    ''' An EndEdit called from a CellValidating handler does not validate the cell again, as in .NET:
+    ''' Mono's grid would, and recurse until the stack overflows.
+    ''' </summary>
+    Protected Overrides Sub OnCellValidating(ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs)
+        If _validating Then Return
+        _validating = True
+        Try
+            MyBase.OnCellValidating(e)
+        Finally
+            _validating = False
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Mono parses the edited text before CellValidating and reports text that does not parse as an
+    ''' ArgumentException. As in .NET, an empty cell only cancels the edit, and other text reaches the
+    ''' DataError handlers as a FormatException.
+    ''' </summary>
+    Protected Overrides Sub OnDataError(ByVal displayErrorDialogIfNoHandler As Boolean, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs)
+        If e.Context = DataGridViewDataErrorContexts.Commit AndAlso TypeOf e.Exception Is ArgumentException Then
+            If CStr(CurrentCell.EditedFormattedValue) = "" Then
+                CancelEdit()
+                Return
+            End If
+            e = New DataGridViewDataErrorEventArgs(New FormatException(e.Exception.Message, e.Exception), e.ColumnIndex, e.RowIndex, e.Context)
+        End If
+        MyBase.OnDataError(displayErrorDialogIfNoHandler, e)
+    End Sub
+#End Region
+
 #Region " Enterキーで上下左右 "
     Public Enum EnterMode_Type
         None
@@ -84,6 +118,8 @@ Public Class DataGridView_Cust
     End Function
 
     Protected Overrides Function ProcessDataGridViewKey(ByVal e As System.Windows.Forms.KeyEventArgs) As Boolean
+        ' A key that a KeyDown handler took (e.Handled) ends here: Mono's grid would process it too.
+        If e.Handled Then Return True
         If EnterFocus = EnterMode_Type.UpDown Then
             If e.KeyCode = Keys.Enter Then
                 ' Only Shift by itself reverses direction; Ctrl+Enter or Ctrl+Shift+Enter still

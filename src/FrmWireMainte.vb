@@ -66,8 +66,7 @@ Public Class FrmWireMainte
             Next
             ''ソート不許可処理
             For Each clmn As DataGridViewColumn In .Columns
-                ' Turning off sorting keeps grid order equal to table order. CellEndEdit depends
-                ' on this when it indexes the table with the grid row index.
+                ' Turning off sorting keeps grid order equal to table order.
                 clmn.SortMode = DataGridViewColumnSortMode.NotSortable
             Next
             ''NullInhibitedの設定変更
@@ -197,7 +196,7 @@ Public Class FrmWireMainte
                     ' The reloaded table starts with every row Unchanged, so the next save builds
                     ' statements only for edits made after this point.
                     _dtWireData = DtWireData
-                    dgvWireMainte.DataSource = _dtWireData
+                    _dvWireData.Table = _dtWireData
                     _reNew = Windows.Forms.DialogResult.Yes
                 End If
             End If
@@ -421,7 +420,7 @@ Public Class FrmWireMainte
         IsNumoff = False
         ' Only rows in the Modified state are rounded. A row added in this session stays Added
         ' after edits, so its typed values skip this step.
-        If _dtWireData.Rows(e.RowIndex).RowState = DataRowState.Modified Then
+        If ChangedRow.RowState = DataRowState.Modified Then
             If dgvWireMainte.Columns(e.ColumnIndex) Is dgvWireMainte.Columns("径") Then
                 IsNumoff = NumberOf(ChangedRow(dgv1.Columns(e.ColumnIndex).Name).ToString, False)
                 If IsNumoff = True Then
