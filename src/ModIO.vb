@@ -136,6 +136,8 @@ Module ModIO
                 ' Quoted fields are accepted, matching the quoting Export_dt applies to commas,
                 ' quotes and line breaks.
                 .HasFieldsEnclosedInQuotes = True
+                ' Blanks are kept, so a quoted field with leading or trailing blanks reads back whole.
+                .TrimWhiteSpace = False
                 .SetDelimiters(",")
             End With
 
