@@ -56,17 +56,56 @@ Public Class DataGridView_Cust
     ''' <summary>
     ''' Mono parses the edited text before CellValidating and reports text that does not parse as an
     ''' ArgumentException. As in .NET, an empty cell only cancels the edit, and other text reaches the
-    ''' DataError handlers as a FormatException.
+    ''' DataError handlers as a FormatException. Mono parses a combo's entry name with the converter of
+    ''' the bound value too, so a combo that is left without a pick only ends its edit.
     ''' </summary>
     Protected Overrides Sub OnDataError(ByVal displayErrorDialogIfNoHandler As Boolean, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs)
         If e.Context = DataGridViewDataErrorContexts.Commit AndAlso TypeOf e.Exception Is ArgumentException Then
-            If CStr(CurrentCell.EditedFormattedValue) = "" Then
+            If TypeOf EditingControl Is ComboBox OrElse CStr(CurrentCell.EditedFormattedValue) = "" Then
                 CancelEdit()
                 Return
             End If
             e = New DataGridViewDataErrorEventArgs(New FormatException(e.Exception.Message, e.Exception), e.ColumnIndex, e.RowIndex, e.Context)
         End If
         MyBase.OnDataError(displayErrorDialogIfNoHandler, e)
+    End Sub
+
+    ''' <summary>
+    ''' Mono formats a combo cell bound through DataSource, DisplayMember and ValueMember with the raw
+    ''' value. As in .NET, the cell shows the DisplayMember of the entry whose ValueMember is the value.
+    ''' </summary>
+    Protected Overrides Sub OnCellFormatting(ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs)
+        MyBase.OnCellFormatting(e)
+        Dim column As DataGridViewComboBoxColumn = TryCast(If(e.ColumnIndex < 0, Nothing, Columns(e.ColumnIndex)), DataGridViewComboBoxColumn)
+        If column Is Nothing OrElse column.DataSource Is Nothing OrElse e.RowIndex < 0 Then Return
+        Dim entries As CurrencyManager = BindingContext(column.DataSource)
+        For Each entry As Object In entries.List
+            If Equals(entries.GetItemProperties()(column.ValueMember).GetValue(entry), e.Value) Then e.Value = entries.GetItemProperties()(column.DisplayMember).GetValue(entry)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Mono's combo editing control opens on its first entry and draws the entries with the line
+    ''' height of Latin text, which leaves an entry with a fallback glyph (種) blank. It opens on the
+    ''' cell's own entry here, with lines as high as its entries' text, and a pick stores the entry's
+    ''' value and ends the edit.
+    ''' </summary>
+    Protected Overrides Sub OnEditingControlShowing(ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs)
+        MyBase.OnEditingControlShowing(e)
+        Dim combo As ComboBox = TryCast(e.Control, ComboBox)
+        If combo Is Nothing OrElse combo.DataSource Is Nothing Then Return
+        For Each entry As Object In combo.Items
+            combo.ItemHeight = Math.Max(combo.ItemHeight, TextRenderer.MeasureText(combo.GetItemText(entry), combo.Font).Height)
+        Next
+        combo.SelectedValue = CurrentCell.Value
+        RemoveHandler combo.SelectionChangeCommitted, AddressOf EditingComboPicked
+        AddHandler combo.SelectionChangeCommitted, AddressOf EditingComboPicked
+    End Sub
+
+    Private Sub EditingComboPicked(ByVal sender As Object, ByVal e As EventArgs)
+        Dim picked As Object = CType(sender, ComboBox).SelectedValue
+        If Not Equals(CurrentCell.Value, picked) Then CurrentCell.Value = picked
+        CancelEdit()
     End Sub
 #End Region
 

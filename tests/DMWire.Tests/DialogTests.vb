@@ -198,6 +198,39 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub SenSyuComboShowsTheNamesOpensOnTheRowsEntryAndSavesAPick()
+        Dim combo As Integer = Grid.Columns("種別").Index + 1
+        ' What the drop-down list does on a click, after it selects the entry.
+        Dim reportPick As MethodInfo = GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Assert.Equal("A種", Grid(combo, 0).FormattedValue)
+        Using boxes As New MessageBoxAnswers(DialogResult.Yes)
+            ' Left without a pick, or picked on its own entry, a row stays unchanged with no message.
+            Grid.CurrentCell = Grid(combo, 1)
+            Grid.BeginEdit(True)
+            Grid.EndEdit()
+            Grid.BeginEdit(True)
+            reportPick.Invoke(Grid.EditingControl, New Object() {EventArgs.Empty})
+            Assert.Equal(DataRowState.Unchanged, CType(Grid.Rows(1).DataBoundItem, DataRowView).Row.RowState)
+
+            Grid.CurrentCell = Grid(combo, 0)
+            Grid.BeginEdit(True)
+            Dim editing As ComboBox = CType(Grid.EditingControl, ComboBox)
+            Assert.Equal("A種", editing.Text)
+            Assert.True(editing.ItemHeight >= TextRenderer.MeasureText("C種", editing.Font).Height)
+            editing.SelectedIndex = 3
+            reportPick.Invoke(editing, New Object() {EventArgs.Empty})
+            SelectRow(1)
+            _form.btnCsvExprot.PerformClick()
+            Assert.Equal(New String() {"ワイヤデータの更新", "更新成功"}, boxes.Captions)
+        End Using
+
+        ImportsDtWireData()
+        Assert.Equal(3, DtWireData.Rows(0)("線種"))
+        Assert.Equal(1, DtWireData.Rows(1)("線種"))
+        Assert.Equal("C種", Grid(combo, 0).FormattedValue)
+    End Sub
+
+    <Fact>
     Public Sub CloseAsksWhenChangesAreUnsavedAndReturnsNo()
         _form.btnRowAdd.PerformClick()
         Using boxes As New MessageBoxAnswers(DialogResult.No, DialogResult.Yes)
