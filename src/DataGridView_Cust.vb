@@ -87,8 +87,9 @@ Public Class DataGridView_Cust
     ''' <summary>
     ''' Mono's combo editing control opens on its first entry and draws the entries with the line
     ''' height of Latin text, which leaves an entry with a fallback glyph (種) blank. It opens on the
-    ''' cell's own entry here, with lines as high as its entries' text, and a pick stores the entry's
-    ''' value and ends the edit.
+    ''' cell's own entry here, with lines as high as its entries' text. A pick stores the entry's value
+    ''' (the row is left as it is when that value is already there) and ends the edit, whose commit
+    ''' would fail on the name.
     ''' </summary>
     Protected Overrides Sub OnEditingControlShowing(ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs)
         MyBase.OnEditingControlShowing(e)
