@@ -79,8 +79,9 @@ Public Class DataGridView_Cust
         Dim column As DataGridViewComboBoxColumn = TryCast(If(e.ColumnIndex < 0, Nothing, Columns(e.ColumnIndex)), DataGridViewComboBoxColumn)
         If column Is Nothing OrElse column.DataSource Is Nothing OrElse e.RowIndex < 0 Then Return
         Dim entries As CurrencyManager = BindingContext(column.DataSource)
+        Dim members As System.ComponentModel.PropertyDescriptorCollection = entries.GetItemProperties()
         For Each entry As Object In entries.List
-            If Equals(entries.GetItemProperties()(column.ValueMember).GetValue(entry), e.Value) Then e.Value = entries.GetItemProperties()(column.DisplayMember).GetValue(entry)
+            If Equals(members(column.ValueMember).GetValue(entry), e.Value) Then e.Value = members(column.DisplayMember).GetValue(entry)
         Next
     End Sub
 
