@@ -26,9 +26,10 @@ Public Class ComboBox_Cust
     <System.ComponentModel.DefaultValue(False)> _
     Overloads Property [ReadOnly]() As Boolean
         Set(ByVal value As Boolean)
+            ' Only a change to read-only keeps the colour, so setting True twice restores the original.
+            If value = True AndAlso _ReadOnly = False Then m_DefaultBackColor = BackColor
             _ReadOnly = value
             If value = True Then
-                m_DefaultBackColor = BackColor
                 BackColor = Color.FromArgb(255, 255, 192)
                 ' An empty menu takes the place of the right-click menu while locked.
                 ContextMenu = New ContextMenu

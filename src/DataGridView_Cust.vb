@@ -144,14 +144,17 @@ Public Class DataGridView_Cust
     Protected Overrides Function ProcessDialogKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
         If EnterFocus = EnterMode_Type.UpDown Then
             If ((keyData And Keys.KeyCode) = Keys.Enter) Then
-                ' Only the key code is compared, so Enter with any modifier also moves down here.
-                Return ProcessDownKey(keyData)
+                ' As in ProcessDataGridViewKey, only Shift by itself reverses direction and no
+                ' modifier is passed on.
+                If (keyData And Keys.Modifiers) <> Keys.Shift Then Return ProcessDownKey(Keys.Enter)
+                Return ProcessUpKey(Keys.Enter)
             End If
         ElseIf EnterFocus = EnterMode_Type.LeftRight Then
             If ((keyData And Keys.KeyCode) = Keys.Enter) Then
                 ' Calling again with Tab does not loop: Tab is not Enter, so it falls through to
-                ' the base handling. Modifiers are not passed on.
-                Return ProcessDialogKey(Keys.Tab)
+                ' the base handling. As in ProcessDataGridViewKey, only Shift by itself goes back.
+                If (keyData And Keys.Modifiers) <> Keys.Shift Then Return ProcessDialogKey(Keys.Tab)
+                Return ProcessDialogKey(Keys.Tab Or Keys.Shift)
             End If
         End If
 

@@ -197,6 +197,8 @@ Public Class FrmWireMainte
                     ' statements only for edits made after this point.
                     _dtWireData = DtWireData
                     _dvWireData.Table = _dtWireData
+                    ' The reloaded table gets the null rules again (this also resets _reNew to No).
+                    DgvSetting()
                     _reNew = Windows.Forms.DialogResult.Yes
                 End If
             End If

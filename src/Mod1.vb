@@ -33,8 +33,8 @@ Module Mod1
                Decimal.Parse(txtbox.Text) <= dcScpEnd Then
                 Return True
             Else
-                MessageBoxCust.Show("入力値が範囲外です。範囲:" & String.Format(scpStart, "0.00") & _
-                                    "～" & String.Format(scpEnd, "0.00"), _
+                MessageBoxCust.Show("入力値が範囲外です。範囲:" & dcScpStart.ToString("0.00") & _
+                                    "～" & dcScpEnd.ToString("0.00"), _
                                     "入力値の規定オーバー", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 If del Then txtbox.Clear()
                 ' Focus goes back to the box so the value can be corrected at once.
@@ -62,6 +62,7 @@ Module Mod1
 
         Dim scMax As Decimal 'スコープ範囲外の最小値を格納
         Dim obMax As Decimal
+        Dim found As Boolean '該当する値が見つかったか
         Dim i As Integer
         Dim j As Integer
 
@@ -74,10 +75,10 @@ Module Mod1
 
                 If scopeStart <= value(i) AndAlso _
                    scopeEnd > value(i) Then
-                    ' Zero marks "nothing found yet", so the result is also 0 when no value
-                    ' matches. A real 0 in the array cannot be told apart from no match.
-                    If obMax = 0 Then
-                        obMax = value(i)
+                    ' The first match is taken as it is, so a real 0 is kept. The result is 0
+                    ' when no value matches.
+                    If found = False Then
+                        obMax = value(i) : found = True
                     Else
                         If obMax < value(i) Then
                             obMax = value(i)
@@ -93,9 +94,9 @@ Module Mod1
 
             For j = 0 To cnt - 1
                 If scopeEnd <= value(j) Then
-                    If scMax = 0 Then
+                    If found = False Then
 
-                        scMax = value(j)
+                        scMax = value(j) : found = True
 
                     Else
 
@@ -126,6 +127,7 @@ Module Mod1
 
         Dim scMax As Decimal = 0 'スコープ範囲外の最小値を格納
         Dim obMax As Decimal = 0
+        Dim found As Boolean = False '該当する値が見つかったか
         Dim i As Integer
         Dim j As Integer
 
@@ -137,8 +139,8 @@ Module Mod1
                 ' range, so each must format as a decimal or the call throws.
                 If scopeStart <= Decimal.Parse(value(i).ToString) AndAlso _
                    scopeEnd > Decimal.Parse(value(i).ToString) Then
-                    If obMax = 0 Then
-                        obMax = Decimal.Parse(value(i).ToString)
+                    If found = False Then
+                        obMax = Decimal.Parse(value(i).ToString) : found = True
                     Else
                         If obMax < Decimal.Parse(value(i).ToString) Then
                             obMax = Decimal.Parse(value(i).ToString)
@@ -156,9 +158,9 @@ Module Mod1
 
                 If scopeEnd <= Decimal.Parse(value(j).ToString) Then
 
-                    If scMax = 0 Then
+                    If found = False Then
 
-                        scMax = Decimal.Parse(value(j).ToString)
+                        scMax = Decimal.Parse(value(j).ToString) : found = True
 
                     Else
 

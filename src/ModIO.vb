@@ -17,8 +17,8 @@ Module ModIO
     End Property
 
     ''' <summary>
-    ''' Returns True when the database exists or a restore was attempted. Returns False when the
-    ''' user declines or no backup exists.
+    ''' Returns True when the database exists or was restored. Returns False when the user declines,
+    ''' no backup exists or the copy fails.
     ''' </summary>
     Public Function FileIsNotFound(ByVal filePath As String, _
                                    ByVal fileName As String) As Boolean
@@ -42,8 +42,8 @@ Module ModIO
                                 ByVal ErrorMsg As String, _
                                 ByVal ErrorMsgTitle As String) As Boolean
 
-        ' The check is case-sensitive, so a name ending in ".MDB" gets ".mdb" appended again.
-        If FileName.EndsWith(".mdb") = False Then FileName &= ".mdb"
+        ' The check ignores case, so a name ending in ".MDB" keeps its extension.
+        If FileName.EndsWith(".mdb", StringComparison.OrdinalIgnoreCase) = False Then FileName &= ".mdb"
 
         Dim filepath As String
         If DirPath.EndsWith("/") Then
@@ -85,6 +85,10 @@ Module ModIO
                         ' file was missing.
                         File.Copy(bufPath, rePath)
                     Catch ex As Exception
+                        MessageBoxCust.Show(ErrorMsg & NewLine & NewLine & ex.Message, ErrorMsgTitle, _
+                                        MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        _AppError = True
+                        Return False
                     End Try
                     MessageBoxCust.Show("「" & FileName & "」の復元が完了しました。", _
                                         "ファイルの復元", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -93,14 +97,13 @@ Module ModIO
             End If
 
         End If
-        ' This line is also reached after a restore, so True means the file existed or a restore
-        ' was attempted.
+        ' This line is also reached after a restore, so True means the file existed or was restored.
         Return True
     End Function
     Public Function MakeDt(ByVal Clmns(,) As String, _
                            ByVal DirPath As String, _
                            ByVal FileName As String) As DataTable
-        If FileName.EndsWith(".csv") = False Then FileName &= ".csv"
+        If FileName.EndsWith(".csv", StringComparison.OrdinalIgnoreCase) = False Then FileName &= ".csv"
 
         Dim filepath As String
         If DirPath.EndsWith("/") Then
@@ -147,9 +150,10 @@ Module ModIO
 
                 dtEnsenSekouData.Clear()
                 While Not parser.EndOfData
-                    ' The header row is skipped and not checked. Fields are mapped by position, so
-                    ' the CSV column order must match Clmns.
-                    If intFirstRowNo = 0 Then parser.ReadFields() : intFirstRowNo = 1 '1行目読み飛ばし
+                    ' The header row is skipped and not checked, and a file of only the header gives
+                    ' an empty table. Fields are mapped by position, so the CSV column order must
+                    ' match Clmns.
+                    If intFirstRowNo = 0 Then parser.ReadFields() : intFirstRowNo = 1 : Continue While '1行目読み飛ばし
 
                     RowData = dtEnsenSekouData.NewRow()
                     ' Assigning ItemArray converts each text field to its column type. A line with
@@ -158,16 +162,16 @@ Module ModIO
                     dtEnsenSekouData.Rows.Add(RowData)
                 End While
             Catch EX As System.Exception
-                ' A bad line ends reading without a message. Rows read so far are returned, still
-                ' in the Added state, and _AppError is not set.
-                Return dtEnsenSekouData
+                ' A bad line ends reading and is reported by the handler below.
+                Throw
             Finally
                 parser.Dispose()
             End Try
 
         Catch ex As System.Exception
 
-            ' Reached when the file cannot be opened, for example when it does not exist.
+            ' Reached when the file cannot be opened, for example when it does not exist, or when a
+            ' line cannot be read.
             MessageBoxCust.Show(FileName + "の読込に失敗しました。" + NewLine _
                                 + FileName + "が存在するか確認してください。" _
                                 + NewLine + NewLine + ex.Message, _
@@ -302,9 +306,10 @@ Module ModIO
             dt.Clear()
             ADapt.Fill(dt)
         Catch ex As Exception
-            ' The caller gets only this message: the table stays cleared and _AppError is not set.
+            ' The table stays cleared, and _AppError tells the caller that the read failed.
             MessageBoxCust.Show("アクセスに失敗しました。", "アクセスエラー", _
                             MessageBoxButtons.OK, MessageBoxIcon.Error)
+            _AppError = True
             Return
         Finally
             cn.Close()
