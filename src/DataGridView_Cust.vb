@@ -144,17 +144,15 @@ Public Class DataGridView_Cust
     Protected Overrides Function ProcessDialogKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
         If EnterFocus = EnterMode_Type.UpDown Then
             If ((keyData And Keys.KeyCode) = Keys.Enter) Then
-                ' As in ProcessDataGridViewKey, only Shift by itself reverses direction and no
-                ' modifier is passed on.
-                If (keyData And Keys.Modifiers) <> Keys.Shift Then Return ProcessDownKey(Keys.Enter)
-                Return ProcessUpKey(Keys.Enter)
+                ' Enter while editing moves as it does otherwise: only Shift by itself reverses
+                ' direction, and no modifier is passed on.
+                Return ProcessDataGridViewKey(New KeyEventArgs(keyData))
             End If
         ElseIf EnterFocus = EnterMode_Type.LeftRight Then
             If ((keyData And Keys.KeyCode) = Keys.Enter) Then
-                ' Calling again with Tab does not loop: Tab is not Enter, so it falls through to
-                ' the base handling. As in ProcessDataGridViewKey, only Shift by itself goes back.
-                If (keyData And Keys.Modifiers) <> Keys.Shift Then Return ProcessDialogKey(Keys.Tab)
-                Return ProcessDialogKey(Keys.Tab Or Keys.Shift)
+                ' Enter while editing moves as it does otherwise. That calls this again with Tab,
+                ' which does not loop: Tab is not Enter, so it falls through to the base handling.
+                Return ProcessDataGridViewKey(New KeyEventArgs(keyData))
             End If
         End If
 
