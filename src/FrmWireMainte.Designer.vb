@@ -31,7 +31,7 @@ Partial Class FrmWireMainte
         Dim lblJyuuryou As System.Windows.Forms.Label
         Dim lblSetudanKajyuuTani As System.Windows.Forms.Label
         Dim Label3 As System.Windows.Forms.Label
-        Me.btnCsvExprot = New System.Windows.Forms.Button()
+        Me.btnSave = New System.Windows.Forms.Button()
         Me.btnDgvReset = New System.Windows.Forms.Button()
         Me.btnRowDelete = New System.Windows.Forms.Button()
         Me.btnRowAdd = New System.Windows.Forms.Button()
@@ -185,14 +185,14 @@ Partial Class FrmWireMainte
         Label3.Text = "[ tf ]"
         Label3.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'btnCsvExprot
+        'btnSave
         '
-        Me.btnCsvExprot.Location = New System.Drawing.Point(11, 16)
-        Me.btnCsvExprot.Name = "btnCsvExprot"
-        Me.btnCsvExprot.Size = New System.Drawing.Size(75, 23)
-        Me.btnCsvExprot.TabIndex = 1
-        Me.btnCsvExprot.Text = "保　　存"
-        Me.btnCsvExprot.UseVisualStyleBackColor = True
+        Me.btnSave.Location = New System.Drawing.Point(11, 16)
+        Me.btnSave.Name = "btnSave"
+        Me.btnSave.Size = New System.Drawing.Size(75, 23)
+        Me.btnSave.TabIndex = 1
+        Me.btnSave.Text = "保　　存"
+        Me.btnSave.UseVisualStyleBackColor = True
         '
         'btnDgvReset
         '
@@ -302,7 +302,7 @@ Partial Class FrmWireMainte
         'GroupBox2
         '
         Me.GroupBox2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.GroupBox2.Controls.Add(Me.btnCsvExprot)
+        Me.GroupBox2.Controls.Add(Me.btnSave)
         Me.GroupBox2.Controls.Add(Me.btnClose)
         Me.GroupBox2.Location = New System.Drawing.Point(520, 432)
         Me.GroupBox2.Name = "GroupBox2"
@@ -353,7 +353,7 @@ Partial Class FrmWireMainte
 
     End Sub
     Friend WithEvents dgvWireMainte As DataGridView_Cust
-    Friend WithEvents btnCsvExprot As System.Windows.Forms.Button
+    Friend WithEvents btnSave As System.Windows.Forms.Button
     Friend WithEvents btnDgvReset As System.Windows.Forms.Button
     Friend WithEvents btnRowDelete As System.Windows.Forms.Button
     Friend WithEvents btnRowAdd As System.Windows.Forms.Button

@@ -176,7 +176,7 @@ Public Class FrmWireMainte
 #End Region
 
     ''保存
-    Private Sub btnCsvExprot_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCsvExprot.Click
+    Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         ''全てのレコードにRowState変化が無い場合、処理を終了
         Dim IsAllnoneRowState As Boolean = Check_dtWireFull()
         If IsAllnoneRowState = False Then

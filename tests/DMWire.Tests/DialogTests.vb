@@ -171,7 +171,7 @@ Public Class DialogTests
     <Fact>
     Public Sub SaveWritesEveryChangeReloadsWithTheLoadLayoutAndReturnsYes()
         Using boxes As New MessageBoxAnswers()
-            _form.btnCsvExprot.PerformClick()
+            _form.btnSave.PerformClick()
             Assert.Equal(New String() {"更新不要"}, boxes.Captions)
         End Using
         Edit(0, "種別", "6×19'S")
@@ -180,8 +180,8 @@ Public Class DialogTests
         _form.btnRowAdd.PerformClick()
 
         Using boxes As New MessageBoxAnswers(DialogResult.No, DialogResult.Yes)
-            _form.btnCsvExprot.PerformClick()
-            _form.btnCsvExprot.PerformClick()
+            _form.btnSave.PerformClick()
+            _form.btnSave.PerformClick()
             Assert.Equal(New String() {"ワイヤデータの更新", "ワイヤデータの更新", "更新成功"}, boxes.Captions)
         End Using
 
@@ -220,7 +220,7 @@ Public Class DialogTests
             editing.SelectedIndex = 3
             reportPick.Invoke(editing, New Object() {EventArgs.Empty})
             SelectRow(1)
-            _form.btnCsvExprot.PerformClick()
+            _form.btnSave.PerformClick()
             Assert.Equal(New String() {"ワイヤデータの更新", "更新成功"}, boxes.Captions)
         End Using
 
