@@ -286,9 +286,9 @@ Public Class FrmWireMainte
 #Region "Row(Delete/Add/Insert)"
     ''行Delete
     Private Sub btnRowDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRowDelete.Click
-        RowDelete1()
+        RowDelete()
     End Sub
-    Private Sub RowDelete1()
+    Private Sub RowDelete()
         ' Deletion is limited to one row at a time. Multiple selections are refused before any
         ' confirmation is shown.
         If dgvWireMainte.SelectedRows.Count > 1 Then
@@ -313,22 +313,20 @@ Public Class FrmWireMainte
             MessageBoxCust.Show("削除したいレコードを選択して下さい。", "行削除エラー", MessageBoxButtons.OK, MessageBoxIcon.Hand)
             Exit Sub
         End If
-        ''行Index
-        Dim r As Integer = dgvWireMainte.CurrentCell.RowIndex + 1
         ''削除処理
-        RowDelete2()
+        DeleteCurrentRow()
     End Sub
-    Private Sub RowDelete2()
+    Private Sub DeleteCurrentRow()
         Dim row As DataGridViewRow
         row = dgvWireMainte.CurrentRow
-        Dim rowViw As DataRowView
-        Dim rowTest As DataRow
+        Dim rowView As DataRowView
+        Dim boundRow As DataRow
         ' Delete on an Added row removes it from the table outright. Any other row is only marked
         ' Deleted, and ArraySQL later turns it into a DELETE.
-        rowViw = row.DataBoundItem
-        rowTest = rowViw.Row
-        rowTest.Delete()
-        rowTest.EndEdit()
+        rowView = row.DataBoundItem
+        boundRow = rowView.Row
+        boundRow.Delete()
+        boundRow.EndEdit()
     End Sub
     ''行Add
     Private Sub btnRowAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRowAdd.Click
@@ -374,16 +372,15 @@ Public Class FrmWireMainte
             End If
             Dim row As DataGridViewRow
             Dim rowView As DataRowView
-            Dim rowTest As DataRow
+            Dim boundRow As DataRow
             row = dgvWireMainte.CurrentRow
             rowView = row.DataBoundItem
-            rowTest = rowView.Row
-            Dim dtTemp As DataTable = _dtWireData
+            boundRow = rowView.Row
             Dim cRow As Integer = dgvWireMainte.CurrentRow.Index
             ' The table index can differ from the grid index because deleted rows remain in the
             ' table but are hidden from the grid. InsertAt needs the table position.
-            Dim cRowI As Integer = dtTemp.Rows.IndexOf(rowTest)
-            InsertRow(dtTemp, cRowI)
+            Dim cRowI As Integer = _dtWireData.Rows.IndexOf(boundRow)
+            InsertRow(_dtWireData, cRowI)
             ' The new row takes the grid position of the row it was inserted before, so cRow now
             ' points at the new row.
             dgvWireMainte.CurrentCell = dgvWireMainte(dgvWireMainte.Columns("種別").Index, cRow)
@@ -480,7 +477,7 @@ Public Class FrmWireMainte
             End If
             ''削除処理
             e.Handled = True
-            RowDelete1()
+            RowDelete()
             Exit Sub
         End If
     End Sub
