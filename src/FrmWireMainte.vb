@@ -178,8 +178,8 @@ Public Class FrmWireMainte
     ''保存
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         ''全てのレコードにRowState変化が無い場合、処理を終了
-        Dim IsAllnoneRowState As Boolean = Check_dtWireFull()
-        If IsAllnoneRowState = False Then
+        Dim IsAllUnchanged As Boolean = IsWireDataUnchanged()
+        If IsAllUnchanged = False Then
             ''処理を続行するか確認
             Dim reInput As DialogResult
             ' Button2 (No) is the default, so pressing Enter does not start a save.
@@ -202,7 +202,7 @@ Public Class FrmWireMainte
                     _reNew = Windows.Forms.DialogResult.Yes
                 End If
             End If
-        ElseIf IsAllnoneRowState = True Then
+        ElseIf IsAllUnchanged = True Then
             ''更新の必要性がない場合
             MessageBoxCust.Show("更新する内容はありません。", "更新不要", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
@@ -342,7 +342,7 @@ Public Class FrmWireMainte
     ''' </summary>
     Private Sub AddRows(Optional ByVal AddCount As Integer = 1)
         With _dtWireData
-            Dim row As DataRow = .NewRow
+            Dim row As DataRow
             Dim i As Integer
             For i = 1 To AddCount
                 row = .NewRow
@@ -412,45 +412,45 @@ Public Class FrmWireMainte
 
         ''----------------------------
         ''数値程度制限下限
-        Dim IsNumoff As Boolean
+        Dim IsNumber As Boolean
         ''変更した要素（DataColumn）の再表示
         Dim ChangedRow As DataRow = ConversionFromDgrToDr(dgv1.Rows(e.RowIndex))
         ''DataRowの変化があった場合のみ
-        IsNumoff = False
+        IsNumber = False
         ' Only rows in the Modified state are rounded. A row added in this session stays Added
         ' after edits, so its typed values skip this step.
         If ChangedRow.RowState = DataRowState.Modified Then
             If dgvWireMainte.Columns(e.ColumnIndex) Is dgvWireMainte.Columns("径") Then
-                IsNumoff = NumberOf(ChangedRow(dgv1.Columns(e.ColumnIndex).Name).ToString, False)
-                If IsNumoff = True Then
+                IsNumber = NumberOf(ChangedRow(dgv1.Columns(e.ColumnIndex).Name).ToString, False)
+                If IsNumber = True Then
                     ' The digits kept, 1, 3, 2, 3, 3 and 4, match the display formats set in
                     ' DgvSetting, so the stored value is what the cell shows. With 1 digit, 12.37
                     ' is kept as 12.3, where the "0.0" format alone would display 12.4.
                     ChangedRow("径") = MyRoundDown(Convert.ToDecimal(ChangedRow("径")), 1)
                 End If
             ElseIf dgvWireMainte.Columns(e.ColumnIndex) Is dgvWireMainte.Columns("上層素線径") Then
-                IsNumoff = NumberOf(ChangedRow(dgv1.Columns(e.ColumnIndex).Name).ToString, False)
-                If IsNumoff = True Then
+                IsNumber = NumberOf(ChangedRow(dgv1.Columns(e.ColumnIndex).Name).ToString, False)
+                If IsNumber = True Then
                     ChangedRow("上層素線径") = MyRoundDown(Convert.ToDecimal(ChangedRow("上層素線径")), 3)
                 End If
             ElseIf dgvWireMainte.Columns(e.ColumnIndex) Is dgvWireMainte.Columns("計算断面積") Then
-                IsNumoff = NumberOf(ChangedRow(dgv1.Columns(e.ColumnIndex).Name).ToString, False)
-                If IsNumoff = True Then
+                IsNumber = NumberOf(ChangedRow(dgv1.Columns(e.ColumnIndex).Name).ToString, False)
+                If IsNumber = True Then
                     ChangedRow("計算断面積") = MyRoundDown(Convert.ToDecimal(ChangedRow("計算断面積")), 2)
                 End If
             ElseIf dgvWireMainte.Columns(e.ColumnIndex) Is dgvWireMainte.Columns("切断荷重_SI") Then
-                IsNumoff = NumberOf(ChangedRow(dgv1.Columns(e.ColumnIndex).Name).ToString, False)
-                If IsNumoff = True Then
+                IsNumber = NumberOf(ChangedRow(dgv1.Columns(e.ColumnIndex).Name).ToString, False)
+                If IsNumber = True Then
                     ChangedRow("切断荷重_SI") = MyRoundDown(Convert.ToDecimal(ChangedRow("切断荷重_SI")), 3)
                 End If
             ElseIf dgvWireMainte.Columns(e.ColumnIndex) Is dgvWireMainte.Columns("切断荷重_CGS") Then
-                IsNumoff = NumberOf(ChangedRow(dgv1.Columns(e.ColumnIndex).Name).ToString, False)
-                If IsNumoff = True Then
+                IsNumber = NumberOf(ChangedRow(dgv1.Columns(e.ColumnIndex).Name).ToString, False)
+                If IsNumber = True Then
                     ChangedRow("切断荷重_CGS") = MyRoundDown(Convert.ToDecimal(ChangedRow("切断荷重_CGS")), 3)
                 End If
             ElseIf dgvWireMainte.Columns(e.ColumnIndex) Is dgvWireMainte.Columns("単位重量") Then
-                IsNumoff = NumberOf(ChangedRow(dgv1.Columns(e.ColumnIndex).Name).ToString, False)
-                If IsNumoff = True Then
+                IsNumber = NumberOf(ChangedRow(dgv1.Columns(e.ColumnIndex).Name).ToString, False)
+                If IsNumber = True Then
                     ChangedRow("単位重量") = MyRoundDown(Convert.ToDecimal(ChangedRow("単位重量")), 4)
                 End If
             End If
@@ -484,10 +484,10 @@ Public Class FrmWireMainte
 
     ''Close
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
-        If Check_dtWireFull() = True Then
+        If IsWireDataUnchanged() = True Then
             ''全てのレコードにRowState変化が無い場合、処理を終了
             Me.Close()
-        ElseIf Check_dtWireFull() = False Then
+        ElseIf IsWireDataUnchanged() = False Then
             ''RowState変化のあるRowが存在する(閉じる場合DtWireDataは破棄される)
             '確認メッセージを表示する.
             Dim result As DialogResult
@@ -504,7 +504,7 @@ Public Class FrmWireMainte
     ''' Returns True only when every row is Unchanged; an empty table also returns True. Added,
     ''' Modified and Deleted rows all count as pending changes.
     ''' </summary>
-    Private Function Check_dtWireFull() As Boolean
+    Private Function IsWireDataUnchanged() As Boolean
         Dim i As Integer
         For i = 0 To _dtWireData.Rows.Count - 1
             Dim Wiredr As DataRow
@@ -517,8 +517,6 @@ Public Class FrmWireMainte
     End Function
 
     Private Sub dgvWireMainte_CellValidating(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles dgvWireMainte.CellValidating
-        Dim ColumnIndexV As Integer = e.ColumnIndex
-        Dim RowIndexV As Integer = e.RowIndex
         Dim newValue As String = e.FormattedValue
         ''■ValueがNullの場合、変更を取止め。
         If String.IsNullOrEmpty(newValue) Then
@@ -527,17 +525,16 @@ Public Class FrmWireMainte
             dgvWireMainte.CancelEdit()
             Exit Sub
         End If
-        Select Case dgvWireMainte.Columns(ColumnIndexV).Name
+        Select Case dgvWireMainte.Columns(e.ColumnIndex).Name
             Case "種別"
-                Dim Doublewidth As Integer
+                Dim byteCount As Integer
                 Dim EncdSHIFTJIS As System.Text.Encoding
-                Dim stringNow As String = CStr(newValue)
                 EncdSHIFTJIS = System.Text.Encoding.GetEncoding("Shift_JIS")
                 ' Shift_JIS counts half-width characters as 1 byte and full-width characters as 2.
                 ' The limit of 15 therefore allows 15 half-width or 7 full-width characters. For
                 ' example, "種別" counts as 4.
-                Doublewidth = EncdSHIFTJIS.GetByteCount(stringNow)
-                If Doublewidth > 15 Then
+                byteCount = EncdSHIFTJIS.GetByteCount(newValue)
+                If byteCount > 15 Then
                     MessageBoxCust.Show("入力値が範囲外です。" & vbCrLf & "【入力可能範囲：半角15文字以内】", "入力値の既定オーバー")
                     e.Cancel = True
                     dgvWireMainte.CancelEdit()
