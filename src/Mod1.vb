@@ -268,7 +268,7 @@ Module Mod1
     Public Function ConversionFromDgrToDr(ByVal dgvRow As DataGridViewRow) As DataRow
         ' The grid must be bound to a DataTable or DataView so that DataBoundItem is a
         ' DataRowView. The row returned is the table's own row, so edits to it reach the table.
-        ConversionFromDgrToDr = CType(CType(dgvRow.DataBoundItem, DataRowView).Row, DataRow)
+        ConversionFromDgrToDr = CType(dgvRow.DataBoundItem, DataRowView).Row
     End Function
     ''' <summary>
     '''  全角数字を半角数字に変換する
@@ -276,7 +276,7 @@ Module Mod1
     Public Function NumHalfConvert(ByVal str As String) As String
         ' Only full-width digits are replaced; full-width signs and decimal points stay as they
         ' are.
-        NumHalfConvert = str.Replace("０", "0").Replace("１", "1").Replace("２", "2").Replace("３", "3").Replace("４", "4").Replace("４", "4").Replace("５", "5").Replace("６", "6").Replace("７", "7").Replace("８", "8").Replace("９", "9")
+        NumHalfConvert = str.Replace("０", "0").Replace("１", "1").Replace("２", "2").Replace("３", "3").Replace("４", "4").Replace("５", "5").Replace("６", "6").Replace("７", "7").Replace("８", "8").Replace("９", "9")
     End Function
     ''' <summary>
     '''  数字に変換できる文字列かを判定する
