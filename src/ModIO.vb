@@ -112,18 +112,18 @@ Module ModIO
             filepath = DirPath & "/" & FileName
         End If
 
-        Dim dtEnsenSekouData As New DataTable
+        Dim dtCsvData As New DataTable
 
         Dim intI As Integer
 
         'データテーブルに列がなければ項目追加
-        If dtEnsenSekouData.Columns.Count = 0 Then
+        If dtCsvData.Columns.Count = 0 Then
 
             ' Clmns is n by 2: (i, 0) is the column name and (i, 1) is a type name for
             ' Type.GetType, such as "System.Decimal".
             For intI = 0 To Clmns.GetLength(0) - 1
 
-                dtEnsenSekouData.Columns.Add(Clmns(intI, 0), Type.GetType(Clmns(intI, 1)))
+                dtCsvData.Columns.Add(Clmns(intI, 0), Type.GetType(Clmns(intI, 1)))
 
             Next
 
@@ -148,22 +148,19 @@ Module ModIO
                 Dim intFirstRowNo As Integer = 0
                 Dim RowData As DataRow
 
-                dtEnsenSekouData.Clear()
+                dtCsvData.Clear()
                 While Not parser.EndOfData
                     ' The header row is skipped and not checked, and a file of only the header gives
                     ' an empty table. Fields are mapped by position, so the CSV column order must
                     ' match Clmns.
                     If intFirstRowNo = 0 Then parser.ReadFields() : intFirstRowNo = 1 : Continue While '1行目読み飛ばし
 
-                    RowData = dtEnsenSekouData.NewRow()
+                    RowData = dtCsvData.NewRow()
                     ' Assigning ItemArray converts each text field to its column type. A line with
                     ' more fields than columns, or with text that cannot convert, throws.
                     RowData.ItemArray = parser.ReadFields()
-                    dtEnsenSekouData.Rows.Add(RowData)
+                    dtCsvData.Rows.Add(RowData)
                 End While
-            Catch EX As System.Exception
-                ' A bad line ends reading and is reported by the handler below.
-                Throw
             Finally
                 parser.Dispose()
             End Try
@@ -177,15 +174,15 @@ Module ModIO
                                 + NewLine + NewLine + ex.Message, _
                                 "CSV LoadError", MessageBoxButtons.OK, MessageBoxIcon.Error)
             _AppError = True
-            Return dtEnsenSekouData
+            Return dtCsvData
 
         End Try
 
         ' Marks the loaded rows Unchanged, so later GetChanges returns only rows edited
         ' afterwards.
-        dtEnsenSekouData.AcceptChanges()
+        dtCsvData.AcceptChanges()
 
-        Return dtEnsenSekouData
+        Return dtCsvData
     End Function
     ''' <summary>
     '''  データテーブルをCSVファイルに書き込む元
@@ -352,11 +349,11 @@ Module ModIO
         Cmd.Transaction = trs
 
         Try
-            For Each i As String In sqlArray
+            For Each sql As String In sqlArray
                 ' Empty strings are skipped, so callers can leave blank entries in the list.
-                If i = "" Then Continue For
+                If sql = "" Then Continue For
 
-                Cmd.CommandText = i
+                Cmd.CommandText = sql
 
                 Cmd.ExecuteNonQuery()
             Next
