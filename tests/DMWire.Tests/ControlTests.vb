@@ -1,7 +1,7 @@
 Imports System.Drawing
 Imports System.Reflection
 
-''' <summary>The project's own grid and combo box as a form that holds them uses them (jobs 15 and 16).</summary>
+''' <summary>The project's own grid and combo box as a form that holds them uses them.</summary>
 Public Class ControlTests
     Implements IDisposable
 

@@ -2,7 +2,7 @@ Imports System.IO
 
 ''' <summary>
 ''' The module calls that the rest of the program makes: power-line data, CSV files and the
-''' database updates (jobs 11 to 13).
+''' database updates.
 ''' </summary>
 Public Class DataTests
 

@@ -1,7 +1,7 @@
 Imports System.Reflection
 
 ''' <summary>
-''' The dialog as the main program opens it, on a copy of the shipped Wire.mdb (jobs 2 and 4 to 10).
+''' The dialog as the main program opens it, on a copy of the shipped Wire.mdb.
 ''' </summary>
 Public Class DialogTests
     Implements IDisposable

@@ -1,6 +1,6 @@
 Imports Gslsn08.Win.Forms
 
-''' <summary>The number helpers of Mod1 as the rest of the program calls them (job 14).</summary>
+''' <summary>The number helpers of Mod1 as the rest of the program calls them.</summary>
 Public Class Mod1Tests
 
     <Fact>

@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>FileIsNotFound as the main program calls it before it opens the dialog (job 3).</summary>
+''' <summary>FileIsNotFound as the main program calls it before it opens the dialog.</summary>
 Public Class RestoreTests
 
     <Fact>
