@@ -57,17 +57,17 @@ Module ModIO
 
         If File.Exists(filepath) = False Then
 
-            Dim intResult As DialogResult = MessageBoxCust.Show(filepath & "が見つかりません。" & NewLine & _
+            Dim answer As DialogResult = MessageBoxCust.Show(filepath & "が見つかりません。" & NewLine & _
                                           "バックアップから復元しますか？", FileName & " ReadError", _
                                           MessageBoxButtons.YesNo, MessageBoxIcon.Question, _
                                           MessageBoxDefaultButton.Button1)
 
-            If intResult = DialogResult.No Then
+            If answer = DialogResult.No Then
 
                 _AppError = True
                 Return False
 
-            ElseIf intResult = DialogResult.Yes Then
+            ElseIf answer = DialogResult.Yes Then
                 ' The backup path is relative to the current working directory, not to the
                 ' executable's folder.
                 Dim bufPath As String = "./backup/" & FileName
