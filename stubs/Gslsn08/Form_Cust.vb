@@ -2,9 +2,8 @@
 Namespace Win.Forms
 
     ''' <summary>
-    ''' A Form whose resize limits are given per axis. A width or height flag set to True keeps
-    ''' that axis at the form's own size; the other axis is limited by FormMinimumSize and
-    ''' FormMaximumSize.
+    ''' A Form whose resize limits come from FormMinimumSize and FormMaximumSize. FormMinWidth or
+    ''' FormMaxWidth set to True puts the form's own width in place of that limit's width.
     ''' </summary>
     Public Class Form_Cust
         Inherits Form
